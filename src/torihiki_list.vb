@@ -70,7 +70,7 @@ Public Class torihiki_list
                 ' to one extra fetch that ends the chain.
                 If j >= 30 Then 'HTMLっとる的に30件ごとにページがわかれる
                     tori_finpagenum = tori_finpagenum + 1
-                    WebBrowser1.Navigate("https://www.mbok.jp/_my3?p=" & tori_finpagenum)
+                    WebBrowser1.Navigate(IIf(torihikiflg = 0, kounyutorihikiurl, hanbaitorihikiurl) & "?p=" & tori_finpagenum)
                 Else
                     ' The loading window closes only after the last page has been read.
                     loading.Close()

@@ -147,8 +147,8 @@ Public Module Pages
 
     ' ---- relist ----
 
-    Private Function Opt(value As Integer, label As String, sel As Integer) As String
-        Return "<option value=""" & value & """" & If(value = sel, " selected", "") & ">" & H(label) & "</option>"
+    Private Function Opt(value As Integer, label As String, sel As String) As String
+        Return "<option value=""" & value & """" & If(CStr(value) = sel, " selected", "") & ">" & H(label) & "</option>"
     End Function
 
     Private Function RelistForm(sess As Session, it As Item, v As Specialized.NameValueCollection, msg As String) As String
@@ -157,22 +157,22 @@ Public Module Pages
         sb.Append("<form action=""" & Site & "/_ia_r?i=" & U(it.Id) & """ method=""post"">" & vbLf)
         sb.Append("<div>終了日 <select name=""period"">")
         For d As Integer = 3 To 7
-            sb.Append(Opt(d, d & "日後", CInt(v("period"))))
+            sb.Append(Opt(d, d & "日後", v("period")))
         Next
         sb.Append("</select></div>" & vbLf & "<div>終了時間帯 <select name=""hour"">")
         For hr As Integer = 0 To 23
-            sb.Append(Opt(hr, HourLabel(hr), CInt(v("hour"))))
+            sb.Append(Opt(hr, HourLabel(hr), v("hour")))
         Next
         sb.Append("</select></div>" & vbLf & "<div>商品の状態 <select name=""item_condition"">")
         For c As Integer = 0 To Conditions.Length - 1
-            sb.Append(Opt(c, Conditions(c), CInt(v("item_condition"))))
+            sb.Append(Opt(c, Conditions(c), v("item_condition")))
         Next
         sb.Append("</select></div>" & vbLf)
         sb.Append("<div>開始価格 <input type=""text"" name=""pri"" value=""" & H(v("pri")) & """>円</div>" & vbLf)
         sb.Append("<div>即決価格 <input type=""text"" name=""upri"" value=""" & H(v("upri")) & """>円</div>" & vbLf)
         sb.Append("<div>自動再出品 <select name=""retry_init"">")
         For r As Integer = 0 To 3
-            sb.Append(Opt(r, CStr(r), CInt(v("retry_init"))))
+            sb.Append(Opt(r, CStr(r), v("retry_init")))
         Next
         sb.Append("</select>回</div>" & vbLf)
         sb.Append("<input type=""submit"" id=""submit"" name=""submit"" value=""確認する"">" & vbLf & "</form>")
@@ -207,7 +207,6 @@ Public Module Pages
         Dim msg As String = ""
         If Not isPost Then
             v = New Specialized.NameValueCollection()
-            v("period") = "3" : v("hour") = "0" : v("item_condition") = "0" : v("retry_init") = "0"
             v("pri") = CStr(it.Price) : v("upri") = ""
             Return RelistForm(sess, it, v, "")
         End If

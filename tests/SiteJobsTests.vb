@@ -1,0 +1,192 @@
+' Jobs that change the site: relist, running items and bulk cancel, trade lists and rating.
+Imports System.Text.RegularExpressions
+
+Public Class SiteJobsTests
+
+    Private Shared Function Row(grid As DataGridView, title As String) As Integer
+        Return Ui.Get(Function() grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = title).Index)
+    End Function
+
+    Private Shared Function ItemPage(url As String) As String
+        Return Site.Page("/_i?i=" & url.Substring(url.IndexOf("i=") + 2))
+    End Function
+
+    <Fact>
+    Sub Relist_SelectedItemsBecomeRunningWithGridValuesAndTrialStopsAfterFive()
+        App.LoggedIn()
+        Ui.Post(Sub() F1.Button3.PerformClick())
+        App.WaitEndedItems()
+        Dim grid As DataGridView = Ui.Get(Function() F1.DataGridView1)
+        Dim titles() As String = {"終了品01", "終了品02", "終了品32", "終了品03", "終了品04", "終了品05"}
+        Dim rows() As Integer = titles.Select(Function(t) Row(grid, t)).ToArray()
+        Ui.Run(Sub()
+                   For Each r As Integer In rows
+                       grid.Item(3, r).Value = "1500"
+                       grid.Item(6, r).Value = "3000"
+                       grid.Item(8, r).Value = "2"
+                   Next
+                   ' The 80 yen item keeps its end price and gets an auto count: the site refuses it.
+                   grid.Item(3, rows(2)).Value = ""
+                   grid.Item(6, rows(2)).Value = ""
+                   F1.ComboBox1.SelectedIndex = 2
+                   F1.ComboBox2.SelectedIndex = 13
+                   F1.ComboBox3.SelectedIndex = 1
+               End Sub)
+        MainFormTests.SelectRows(rows)
+        Ui.Post(Sub() F1.Button2.PerformClick())
+        Assert.StartsWith("評価版のため再出品数に制限があります。", Ui.Answer())
+        Assert.Equal("選択したアイテムの再出品が全て終了しました。", Ui.AnswerAfterReauth(Of saininshou)(Function(f) f.Button1))
+        Dim queue() As String = Ui.Get(Function() F1.ListBox4.Items.Cast(Of String).ToArray())
+        Assert.Equal(6, queue.Length)
+        Assert.Equal(5, Ui.Get(Function() shuppinnum))
+        Dim ends As String = Today.AddDays(5).ToString("yyyy/MM/dd") & " 13:"
+        For i As Integer = 0 To 5
+            Dim page As String = ItemPage(queue(i))
+            If i = 5 Or page.Contains("終了品32") Then
+                Assert.Contains("<td>終了</td>", page)
+            Else
+                Assert.Contains("<td>出品中</td>", page)
+                Assert.Contains("<td>1,500円</td>", page)
+                Assert.Contains("<td>3,000円</td>", page)
+                Assert.Contains("<td>2回</td>", page)
+                Assert.Contains("<td>" & ends, page)
+                Assert.Contains("<td>新品、未使用</td>", page)
+            End If
+        Next
+        Ui.Post(Sub() F1.再出品RToolStripMenuItem.PerformClick())
+        Assert.StartsWith("評価版のため再出品できません。", Ui.Answer())
+    End Sub
+
+    ' Opens リスト表示 > 出品中アイテムリスト and waits until every page is read.
+    Private Shared Function RunningList() As shuppinchu
+        App.LoggedIn()
+        Ui.Post(Sub() F1.出品中アイテムリストToolStripMenuItem.PerformClick())
+        Dim f As shuppinchu = Ui.Opened(Of shuppinchu)()
+        Ui.WaitFor(Function() f.ToolStripStatusLabel1.Text.EndsWith("件の出品中アイテムがあります。") AndAlso
+                       Not Application.OpenForms.OfType(Of loading).Any(Function(l) l.Visible))
+        Return f
+    End Function
+
+    <Fact>
+    Sub RunningItems_ListedOverAllPagesOpenedAndWrittenToCsv()
+        Dim f As shuppinchu = RunningList()
+        Try
+            Dim html As String = Site.Page("/_my1") & Site.Page("/_my1?p=2")
+            Dim titles = Regex.Matches(html, "_i\?i=\d+"">([^<]+)<").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToList()
+            Assert.True(titles.Count > 30)
+            Assert.Equal(titles, Ui.Get(Function() f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToList()))
+            Dim r2 As Integer = Row(f.DataGridView1, "出品中02")
+            Assert.Equal("2,020円", Ui.Get(Function() CStr(f.DataGridView1.Item(2, r2).Value)))
+            Assert.Matches("^\d+(日|時間|分)$", Ui.Get(Function() CStr(f.DataGridView1.Item(3, r2).Value)))
+
+            Ui.Run(Sub()
+                       f.DataGridView1.CurrentCell = f.DataGridView1.Item(1, r2)
+                       GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.DataGridView1, {New DataGridViewCellEventArgs(1, r2)})
+                   End Sub)
+            Dim check As itemcheck = Ui.Opened(Of itemcheck)()
+            Ui.WaitFor(Function() check.Text.Contains("出品中02"))
+            Ui.Run(Sub() check.Close())
+
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "rembok-test-" & Guid.NewGuid.ToString & ".csv")
+            Ui.Post(Sub() f.Button3.PerformClick())
+            Dim dialogField = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f.SaveFileDialog1)
+            Ui.WaitFor(Function() CType(dialogField("openSaveButton"), Button).FindForm() IsNot Nothing AndAlso CType(dialogField("openSaveButton"), Button).FindForm().Visible)
+            Ui.Post(Sub()
+                        CType(dialogField("fileNameComboBox"), ComboBox).Text = file
+                        CType(dialogField("openSaveButton"), Button).PerformClick()
+                    End Sub)
+            Assert.Equal("出品中アイテムリストを保存しました。", Ui.Answer())
+            Dim lines() As String = IO.File.ReadAllLines(file, Text.Encoding.GetEncoding("Shift-JIS"))
+            Assert.Equal("No,タイトル,価格,残り時間,商品URL", lines(0))
+            Assert.Equal(titles.Count + 1, lines.Length)
+            Assert.StartsWith("""1"",""" & titles(0) & """,""", lines(1))
+            IO.File.Delete(file)
+        Finally
+            Ui.Run(Sub() f.Close())
+        End Try
+    End Sub
+
+    <Fact>
+    Sub BulkCancel_SelectedItemsEndAndTheOneWithBidsStaysRunning()
+        Dim f As shuppinchu = RunningList()
+        Try
+            Dim titles() As String = {"出品中03", "出品中01", "出品中04"}
+            Dim rows() As Integer = titles.Select(Function(t) Row(f.DataGridView1, t)).ToArray()
+            Dim urls() As String = rows.Select(Function(r) Ui.Get(Function() CStr(f.DataGridView1.Item(4, r).Value))).ToArray()
+            Ui.Run(Sub()
+                       f.DataGridView1.ClearSelection()
+                       For Each r As Integer In rows
+                           f.DataGridView1.Rows(r).Selected = True
+                       Next
+                   End Sub)
+            Ui.Post(Sub() f.Button1.PerformClick())
+            Assert.StartsWith("選択した商品を一括出品キャンセルしますか？", Ui.Answer())
+            Assert.Equal("選択したアイテムの出品キャンセルが全て終了しました。", Ui.AnswerAfterReauth(Of c_saininshou)(Function(d) d.Button1))
+            Assert.Contains("<td>終了</td>", ItemPage(urls(0)))
+            Assert.Contains("<td>出品中</td>", ItemPage(urls(1)))
+            Assert.Contains("<td>終了</td>", ItemPage(urls(2)))
+        Finally
+            Ui.Run(Sub() f.Close())
+        End Try
+    End Sub
+
+    ' Opens a trade list from the menu, answering the re-authentication dialog when asked.
+    Private Shared Function TradeList(item As Func(Of ToolStripMenuItem)) As torihiki_list
+        App.LoggedIn()
+        Ui.Post(Sub() item().PerformClick())
+        Dim f As torihiki_list = Ui.Opened(Of torihiki_list)()
+        Dim pressed As Boolean = False
+        Ui.WaitFor(Function()
+                       Dim d As h_saininshou = Application.OpenForms.OfType(Of h_saininshou).FirstOrDefault(Function(x) x.Visible)
+                       If d IsNot Nothing And Not pressed Then
+                           pressed = True
+                           d.Button1.PerformClick()
+                       End If
+                       Return f.ToolStripStatusLabel1.Text.EndsWith("件の取引アイテムがあります。") AndAlso
+                           Not Application.OpenForms.OfType(Of loading).Any(Function(l) l.Visible)
+                   End Function)
+        Return f
+    End Function
+
+    Private Shared Function Cells(f As torihiki_list, row As Integer) As String()
+        Return Ui.Get(Function() Enumerable.Range(0, 4).Select(Function(c) CStr(f.DataGridView1.Item(c, row).Value)).ToArray())
+    End Function
+
+    <Fact>
+    Sub TradeLists_PurchasesOverAllPagesAndSalesWithStatusPriceAndParty()
+        Dim f As torihiki_list = TradeList(Function() F1.購入取引リストToolStripMenuItem)
+        Assert.Equal(32, Ui.Get(Function() f.DataGridView1.RowCount))
+        Assert.Equal({"未手続き", "購入品05", "505円", "出品者05"}, Cells(f, 4))
+        Assert.Equal({"モバペイ支払前", "購入品31", "531円", "出品者31"}, Cells(f, 30))
+        For r As Integer = 0 To 31
+            Dim c() As String = Cells(f, r)
+            Assert.StartsWith("購入品", c(1))
+            Assert.Equal(If(c(0) = "評価前", Color.Red, Color.Gray), Ui.Get(Function() f.DataGridView1.Item(0, r).Style.ForeColor))
+        Next
+        f = TradeList(Function() F1.販売取引リストToolStripMenuItem)
+        Assert.Equal("落札者", Ui.Get(Function() f.DataGridView1.Columns(3).Name))
+        Assert.Equal(3, Ui.Get(Function() f.DataGridView1.RowCount))
+        Assert.Equal({"評価前", "販売品02", "902円", "落札者02"}, Cells(f, 1))
+        Ui.Run(Sub() f.Close())
+    End Sub
+
+    <Fact>
+    Sub Rating_OpensRatingPageWithSavedScoreAndMessage()
+        SaveSetting("rembok", "setting", "k_hyouka_score", "1")
+        SaveSetting("rembok", "setting", "k_hyouka_message", "迅速な対応ありがとうございました")
+        Dim f As torihiki_list = TradeList(Function() F1.購入取引リストToolStripMenuItem)
+        Ui.Run(Sub() f.DataGridView1.CurrentCell = f.DataGridView1.Item(1, 6))
+        Ui.Run(Sub() f.Button2.PerformClick())
+        Dim h As hyouka = Ui.Opened(Of hyouka)()
+        Ui.WaitFor(Function() h.WebBrowser1.Document IsNot Nothing AndAlso h.WebBrowser1.Url.ToString.Contains("_tr8?tr=3007") AndAlso
+                       h.WebBrowser1.Document.All.GetElementsByName("comment")(0).InnerText = "迅速な対応ありがとうございました")
+        Dim checks() As String = Ui.Get(Function() h.WebBrowser1.Document.All.GetElementsByName("score").Cast(Of HtmlElement).Select(Function(e) e.GetAttribute("checked")).ToArray())
+        Assert.Equal(3, checks.Length)
+        Assert.True(checks(1) <> "" And checks(1) <> "False")
+        Assert.True(checks(0) = "" Or checks(0) = "False")
+        Ui.Run(Sub()
+                   h.Close()
+                   f.Close()
+               End Sub)
+    End Sub
+End Class
