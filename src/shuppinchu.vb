@@ -19,6 +19,7 @@ Public Class shuppinchu
         Me.Icon = Form1.Icon
 
         WebBrowser1.ScriptErrorsSuppressed = True
+        shuppinchu_finpagenum = 1             'ページ番号を1に
         loading_disp()                       'ロード画面表示
         WebBrowser1.Navigate(shuppinchuurl)
 

@@ -99,6 +99,7 @@ Public Class torihiki_list
         Me.Icon = Form1.Icon
         ' The browser is hidden, so script error dialogs from the site are suppressed.
         WebBrowser1.ScriptErrorsSuppressed = True
+        tori_finpagenum = 1
         loading_disp()
         If torihikiflg = 0 Then
             Me.Text = "購入取引リスト"

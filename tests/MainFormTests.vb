@@ -54,9 +54,7 @@ Public Class MainFormTests
 
     <Fact>
     Sub EndedItems_ReloadReadsEveryPageWithPriceAndDate()
-        App.LoggedIn()
-        Ui.Post(Sub() F1.Button3.PerformClick())
-        App.WaitEndedItems()
+        App.Reloaded()
         Dim html As String = Site.Page("/_my2") & Site.Page("/_my2?p=2")
         Dim titles = Text.RegularExpressions.Regex.Matches(html, "_i\?i=\d+"">([^<]+)<").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToList()
         Assert.True(titles.Count > 30)
@@ -97,7 +95,7 @@ Public Class MainFormTests
 
     <Fact>
     Sub BulkPrices_RefusesBadInputThenWritesAndClearsEveryRow()
-        App.LoggedIn()
+        App.Reloaded()
         For Each c In {({"500", "400", "即決価格が再出品価格より小さいです。"}),
                        ({"", "400", "再出品価格も入力してください。"}),
                        ({"", "", "再出品価格、即決価格が入力されていません。"}),
@@ -141,9 +139,7 @@ Public Class MainFormTests
 
     <Fact>
     Sub EditPriceCell_ChecksRangeAndBuyNowAgainstRelistOrEndPrice()
-        App.LoggedIn()
-        Ui.Post(Sub() F1.Button5.PerformClick())
-        Ui.Answer()
+        App.Reloaded()
         EditCell(3, 0, "0")
         Assert.Equal("1円以上の金額を入力してください。", Ui.Answer())
         Assert.Equal("", Cell(3, 0))
@@ -165,7 +161,7 @@ Public Class MainFormTests
 
     <Fact>
     Sub AutoRelistCount_SetAndClearedOnSelectedRowsOnly()
-        App.LoggedIn()
+        App.Reloaded()
         SelectRows()
         Ui.Post(Sub() F1.Button6.PerformClick())
         Assert.Equal("商品を選択してください。", Ui.Answer())

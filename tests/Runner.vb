@@ -20,6 +20,7 @@ Public Module Runner
                 Threading.Thread.Sleep(100)
             Loop
         End Using
+        Ui.Stop()
         Site.StopSite()
         Console.WriteLine(passed & " passed, " & failed & " failed")
         Return If(failed = 0, 0, 1)

@@ -13,9 +13,7 @@ Public Class SiteJobsTests
 
     <Fact>
     Sub Relist_SelectedItemsBecomeRunningWithGridValuesAndTrialStopsAfterFive()
-        App.LoggedIn()
-        Ui.Post(Sub() F1.Button3.PerformClick())
-        App.WaitEndedItems()
+        App.Reloaded()
         Dim grid As DataGridView = Ui.Get(Function() F1.DataGridView1)
         Dim titles() As String = {"終了品01", "終了品02", "終了品32", "終了品03", "終了品04", "終了品05"}
         Dim rows() As Integer = titles.Select(Function(t) Row(grid, t)).ToArray()

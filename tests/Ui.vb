@@ -23,6 +23,10 @@ Public Module Ui
         ready.WaitOne()
     End Sub
 
+    Sub [Stop]()
+        If pump IsNot Nothing Then pump.Invoke(New Action(AddressOf Application.ExitThread))
+    End Sub
+
     ' Runs f on the UI thread and returns its value; f must not open a modal window.
     Function [Get](Of T)(f As Func(Of T)) As T
         Return CType(pump.Invoke(f), T)
@@ -53,19 +57,25 @@ Public Module Ui
         Return CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
     End Function
 
-    ' Waits for a message box, closes it with the given answer and returns its text.
+    ' Waits for a message box, closes it with the given answer and returns its text once the code
+    ' that showed it has gone on (Mono runs invoked calls inside the modal loop, so the box must be
+    ' gone, and the caller's next lines run, before the test reads what they did).
     Function Answer(Optional result As DialogResult = DialogResult.OK) As String
         Dim text As String = Nothing
+        Dim box As Form = Nothing
         WaitFor(Function()
                     For Each f As Form In Application.OpenForms
                         If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                             text = MessageText(f)
+                            box = f
                             f.DialogResult = result
                             Return True
                         End If
                     Next
                     Return False
                 End Function)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Contains(box))
+        Threading.Thread.Sleep(300)
         Return text
     End Function
 
@@ -73,12 +83,14 @@ Public Module Ui
     ' type T that the site asks for on the way.
     Function AnswerAfterReauth(Of T As Form)(ok As Func(Of T, Button), Optional seconds As Integer = 180) As String
         Dim text As String = Nothing
+        Dim box As Form = Nothing
         Dim pressed As New List(Of T)
         WaitFor(Function()
                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                         If Not f.Visible Then Continue For
                         If f.GetType().Name = "MessageBoxForm" Then
                             text = MessageText(f)
+                            box = f
                             f.DialogResult = DialogResult.OK
                             Return True
                         ElseIf TypeOf f Is T AndAlso Not pressed.Contains(CType(f, T)) Then
@@ -89,6 +101,8 @@ Public Module Ui
                     Next
                     Return False
                 End Function, seconds)
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Contains(box))
+        Threading.Thread.Sleep(300)
         Return text
     End Function
 
@@ -186,10 +200,18 @@ Public Module App
             End If
             Dim dlg As login = Ui.Opened(Of login)()
             Ui.Post(Sub() dlg.Button1.PerformClick())
+            WaitEndedItems()
         End If
-        WaitEndedItems()
+        Ui.WaitFor(Function() Not Application.OpenForms.OfType(Of loading).Any(Function(f) f.Visible))
         ' A fresh start: no trial run has used up its items yet.
         Ui.Run(Sub() hyoukaflg = False)
+    End Sub
+
+    ' Logged in with the grid freshly read by 終了アイテム再読み込み.
+    Sub Reloaded()
+        LoggedIn()
+        Ui.Post(Sub() F1.Button3.PerformClick())
+        WaitEndedItems()
     End Sub
 
     Sub WaitEndedItems()

@@ -75,6 +75,19 @@ Namespace Mono.WebKit
             End Get
         End Property
 
+        ''' <summary>The form whose start and end tags in the page's source enclose the position.</summary>
+        Friend Function FormAround(position As Integer) As Elem
+            If position < 0 Then Return Nothing
+            For Each f As Elem In AllElements().Where(Function(e) e.Tag = "form")
+                Dim start As Integer = f.Node.StreamPosition
+                If start < 0 OrElse start > position Then Continue For
+                Dim finish As Integer = Hap.Text.IndexOf("</form", start, StringComparison.OrdinalIgnoreCase)
+                If finish < 0 Then finish = Hap.Text.Length
+                If position < finish Then Return f
+            Next
+            Return Nothing
+        End Function
+
         Friend Sub Changed()
             Browser.DocChanged(Me)
         End Sub
@@ -104,7 +117,7 @@ Namespace Mono.WebKit
         ''' <summary>Sends the form's successful controls, as a browser does, as a new load.</summary>
         Friend Sub Submit(form As Elem, submitter As Elem)
             Dim fields As New List(Of KeyValuePair(Of String, String))
-            For Each e As Elem In form.Descendants()
+            For Each e As Elem In AllElements().Where(Function(x) x.IsField AndAlso x.Form() Is form)
                 Dim name As String = e.Attr("name")
                 If e.Node.Attributes.Contains("disabled") Then Continue For
                 If String.IsNullOrEmpty(name) Then Continue For
@@ -273,6 +286,7 @@ Namespace Mono.WebKit
 
         Public Function GetElementById(id As String) As IElement Implements IDocument.GetElementById
             ' Like the browser on Windows, an element named so is found when none has that id.
+            If String.IsNullOrEmpty(id) Then Return Nothing
             Return If(AllElements().FirstOrDefault(Function(e) e.Attr("id") = id),
                       AllElements().FirstOrDefault(Function(e) e.Attr("name") = id))
         End Function

@@ -52,15 +52,23 @@ Namespace Mono.WebKit
             End Get
         End Property
 
-        ''' <summary>The form the field belongs to: the form it stands in.</summary>
+        ''' <summary>The form the field belongs to: the form it stands in or, as in a browser, when the
+        ''' page closed the form early (a form opened in a table cell), the form whose start tag comes
+        ''' before the field in the page and whose end tag comes after it.</summary>
         Friend Function Form() As Elem
             Dim p As HtmlNode = Node.ParentNode
             While p IsNot Nothing
                 If p.Name = "form" Then Return OwnerDoc.Wrap(p)
                 p = p.ParentNode
             End While
-            Return Nothing
+            Return OwnerDoc.FormAround(Node.StreamPosition)
         End Function
+
+        Friend ReadOnly Property IsField As Boolean
+            Get
+                Return Tag = "input" OrElse Tag = "select" OrElse Tag = "textarea" OrElse Tag = "button"
+            End Get
+        End Property
 
         Friend Function Descendants() As IEnumerable(Of Elem)
             Return Node.Descendants().Where(Function(n) n.NodeType = HtmlNodeType.Element).Select(Function(n) OwnerDoc.Wrap(n))

@@ -16,9 +16,14 @@ Namespace Mono.WebKit
         Private current As Doc
         Private loadGen As Integer
         Private closed As Boolean
-        Private status As String = ""
         Private view As PageView
         Private renderPending As Boolean
+        ' What Mono's WebBrowser believes of the document: ready from LoadFinished until the next
+        ' Navigate or LoadStarted (see Reload).
+        Private monoReady As Boolean
+
+        Private Shared ReadOnly ReadyField As Reflection.FieldInfo =
+            GetType(WF.WebBrowserBase).GetField("documentReady", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
         Public Sub New()
         End Sub
@@ -40,6 +45,7 @@ Namespace Mono.WebKit
                 Report("Navigating", ex)
             End Try
             If gen <> loadGen OrElse closed Then Return
+            monoReady = False
             SetStatus("読み込み中: " & req.Url)
             System.Threading.ThreadPool.QueueUserWorkItem(
                 Sub(state)
@@ -47,6 +53,7 @@ Namespace Mono.WebKit
                     Try
                         d = Http.Fetch(req, Me)
                     Catch ex As System.Exception
+                        Console.Error.WriteLine("mono-webkit: could not load " & req.Url & ": " & ex.Message)
                         d = Doc.ErrorPage(Me, req.Url, ex.Message)
                     End Try
                     Post(Sub() EndLoad(d, gen))
@@ -64,6 +71,7 @@ Namespace Mono.WebKit
             If gen <> loadGen OrElse closed Then Return
             SetStatus("完了")
             RenderNow()
+            monoReady = True
             ' As with the browser on Windows, an exception thrown by a DocumentCompleted
             ' handler stops at the engine and the next load goes on.
             Try
@@ -88,7 +96,6 @@ Namespace Mono.WebKit
         End Sub
 
         Private Sub SetStatus(text As String)
-            status = text
             Try
                 RaiseEvent StatusChanged(Me, New StatusChangedEventArgs(text, 0))
             Catch ex As System.Exception
@@ -126,6 +133,10 @@ Namespace Mono.WebKit
 
         Public Function Load(handle As IntPtr, width As Integer, height As Integer) As Boolean
             host = WF.Control.FromHandle(handle)
+            ' The control's finalizer would call Shutdown through the proxy on the finalizer thread
+            ' at exit, where Mono's remoting cannot reach the engine and the process dies; an
+            ' undisposed control has nothing left to free then anyway.
+            If host IsNot Nothing Then GC.SuppressFinalize(host)
             Return True
         End Function
 
@@ -185,6 +196,7 @@ Namespace Mono.WebKit
         ' ---- INavigation ----
 
         Public Sub Go(url As String) Implements INavigation.Go
+            monoReady = False
             StartLoad(New PageRequest(Http.Normalize(url), "GET", Nothing, Nothing, If(current Is Nothing, Nothing, current.Url)))
         End Sub
 
@@ -205,8 +217,19 @@ Namespace Mono.WebKit
             SetStatus("")
         End Sub
 
+        ''' <summary>WebBrowser.Refresh: the page stays as it is and is drawn again, with no load and
+        ''' no event, as Refresh does on Windows.</summary>
+        ''' <remarks>Mono's Control calls Refresh whenever a control is enabled or disabled, which
+        ''' happens to every window around each modal dialog (MsgBox, ShowDialog), and its
+        ''' WebBrowser.Refresh marks the document not ready before it calls this; the mark is put
+        ''' back, so WebBrowser.Document stays available while and after a dialog shows.</remarks>
         Public Sub Reload() Implements INavigation.Reload
-            If current IsNot Nothing Then Go(current.Url)
+            Try
+                If ReadyField IsNot Nothing AndAlso TypeOf host Is WF.WebBrowserBase Then ReadyField.SetValue(host, monoReady)
+            Catch ex As System.Exception
+                Console.Error.WriteLine("mono-webkit: could not keep the document ready: " & ex.Message)
+            End Try
+            If current IsNot Nothing Then DocChanged(current)
         End Sub
 
         Public Sub Reload(opt As ReloadOption) Implements INavigation.Reload

@@ -88,6 +88,10 @@ Namespace Mono.WebKit
 
                 Dim hr As HttpWebRequest = DirectCast(WebRequest.Create(MapUri(u)), HttpWebRequest)
                 hr.AllowAutoRedirect = False
+                ' A fresh connection for each request: a kept-alive one that the server has closed
+                ' in the meantime makes Mono's next request on it fail.
+                hr.KeepAlive = False
+                hr.ServicePoint.ConnectionLimit = 16
                 hr.Method = method
                 hr.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 6.1; mono-webkit stand-in)"
                 hr.Accept = "*/*"
