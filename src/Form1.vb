@@ -249,6 +249,7 @@ err1:
     Private Function f_saishuppin() As Integer
         Dim rows1 As Integer = 0
         shuppinnum = 0
+        proc_num = 0
         ListBox1.Items.Clear()
         ListBox3.Items.Clear()
         ListBox4.Items.Clear()

@@ -55,6 +55,46 @@ Public Class SiteJobsTests
         Assert.StartsWith("評価版のため再出品できません。", Ui.Answer())
     End Sub
 
+    <Fact>
+    Sub Relist_StopAtConfirmLeavesConfirmingToTheUserAndForcedStopEndsTheRun()
+        App.Reloaded()
+        Dim grid As DataGridView = Ui.Get(Function() F1.DataGridView1)
+        Dim rows() As Integer = {Row(grid, "終了品06"), Row(grid, "終了品07"), Row(grid, "終了品08")}
+        SaveSetting("rembok", "setting", "s_stop", "1")
+        Ui.Run(Sub() get_setting_registry())
+        Try
+            MainFormTests.SelectRows(rows(0))
+            Ui.Post(Sub() F1.Button2.PerformClick())
+            Ui.Answer()
+            Dim f As saishuppin = Nothing
+            Ui.WaitPressing(Of saininshou)(Function(d) d.Button1, Function()
+                                                                     f = Application.OpenForms.OfType(Of saishuppin).FirstOrDefault()
+                                                                     Return f IsNot Nothing AndAlso f.WebBrowser1.Document IsNot Nothing AndAlso f.WebBrowser1.Document.Title.Contains("確認")
+                                                                 End Function)
+            Threading.Thread.Sleep(3000)
+            Assert.False(Ui.Get(Function() f.Button1.Visible))
+            Assert.Contains("確認", Ui.Get(Function() f.WebBrowser1.Document.Title))
+            Assert.Contains("<td>終了</td>", ItemPage(Ui.Get(Function() CStr(F1.ListBox4.Items(0)))))
+            Ui.Run(Sub() f.Close())
+        Finally
+            DeleteSetting("rembok", "setting", "s_stop")
+            Ui.Run(Sub() get_setting_registry())
+        End Try
+        Ui.Run(Sub() hyoukaflg = False)
+        MainFormTests.SelectRows(rows(1), rows(2))
+        Ui.Post(Sub() F1.Button2.PerformClick())
+        Ui.Answer()
+        Dim s As saishuppin = Ui.Opened(Of saishuppin)()
+        Assert.True(Ui.Get(Function() s.Button1.Visible))
+        Ui.Post(Sub() s.Button1.PerformClick())
+        Assert.Equal("再出品を強制STOPしました。", Ui.Answer())
+        Threading.Thread.Sleep(2000)
+        Assert.False(Ui.Get(Function() F1.Timer1.Enabled))
+        Assert.Equal(1, Ui.Get(Function() shuppinnum))
+        Assert.Contains("<td>終了</td>", ItemPage(Ui.Get(Function() CStr(F1.ListBox4.Items(1)))))
+        Assert.True(Ui.Get(Function() hyoukaflg))
+    End Sub
+
     ' Opens リスト表示 > 出品中アイテムリスト and waits until every page is read.
     Private Shared Function RunningList() As shuppinchu
         App.LoggedIn()
@@ -133,16 +173,9 @@ Public Class SiteJobsTests
         App.LoggedIn()
         Ui.Post(Sub() item().PerformClick())
         Dim f As torihiki_list = Ui.Opened(Of torihiki_list)()
-        Dim pressed As Boolean = False
-        Ui.WaitFor(Function()
-                       Dim d As h_saininshou = Application.OpenForms.OfType(Of h_saininshou).FirstOrDefault(Function(x) x.Visible)
-                       If d IsNot Nothing And Not pressed Then
-                           pressed = True
-                           d.Button1.PerformClick()
-                       End If
-                       Return f.ToolStripStatusLabel1.Text.EndsWith("件の取引アイテムがあります。") AndAlso
-                           Not Application.OpenForms.OfType(Of loading).Any(Function(l) l.Visible)
-                   End Function)
+        Ui.WaitPressing(Of h_saininshou)(Function(d) d.Button1,
+                                          Function() f.ToolStripStatusLabel1.Text.EndsWith("件の取引アイテムがあります。") AndAlso
+                                              Not Application.OpenForms.OfType(Of loading).Any(Function(l) l.Visible))
         Return f
     End Function
 

@@ -79,31 +79,24 @@ Public Module Ui
         Return text
     End Function
 
-    ' Waits for the next message box like Answer, pressing OK on each re-authentication dialog of
-    ' type T that the site asks for on the way.
-    Function AnswerAfterReauth(Of T As Form)(ok As Func(Of T, Button), Optional seconds As Integer = 180) As String
-        Dim text As String = Nothing
-        Dim box As Form = Nothing
+    ' Waits until cond holds, pressing OK once on each re-authentication dialog of type T that the
+    ' site asks for on the way.
+    Sub WaitPressing(Of T As Form)(ok As Func(Of T, Button), cond As Func(Of Boolean), Optional seconds As Integer = 180)
         Dim pressed As New List(Of T)
         WaitFor(Function()
-                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        If Not f.Visible Then Continue For
-                        If f.GetType().Name = "MessageBoxForm" Then
-                            text = MessageText(f)
-                            box = f
-                            f.DialogResult = DialogResult.OK
-                            Return True
-                        ElseIf TypeOf f Is T AndAlso Not pressed.Contains(CType(f, T)) Then
-                            pressed.Add(CType(f, T))
-                            Dim b As Button = ok(CType(f, T))
-                            pump.BeginInvoke(New Action(Sub() b.PerformClick()))
-                        End If
+                    For Each f As T In Application.OpenForms.OfType(Of T).Where(Function(x) x.Visible And Not pressed.Contains(x)).ToArray()
+                        pressed.Add(f)
+                        Dim b As Button = ok(f)
+                        pump.BeginInvoke(New Action(Sub() b.PerformClick()))
                     Next
-                    Return False
+                    Return cond()
                 End Function, seconds)
-        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Contains(box))
-        Threading.Thread.Sleep(300)
-        Return text
+    End Sub
+
+    ' Answer for the message box that ends a run with re-authentication dialogs of type T on the way.
+    Function AnswerAfterReauth(Of T As Form)(ok As Func(Of T, Button)) As String
+        WaitPressing(ok, Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible))
+        Return Answer()
     End Function
 
     ' Waits for a visible form of type T.

@@ -44,6 +44,7 @@ Namespace Mono.WebKit
                 AddHandler b.Click, Sub(sender As Object, args As EventArgs) d.ClickOn(target)
                 buttons.Controls.Add(b)
             Next
+            buttons.Visible = buttons.Controls.Count > 0
         End Sub
 
     End Class
