@@ -190,9 +190,9 @@ Public Class SiteJobsTests
         Assert.Equal({"未手続き", "購入品05", "505円", "出品者05"}, Cells(f, 4))
         Assert.Equal({"モバペイ支払前", "購入品31", "531円", "出品者31"}, Cells(f, 30))
         For r As Integer = 0 To 31
-            Dim c() As String = Cells(f, r)
+            Dim c() As String = Cells(f, r), row As Integer = r
             Assert.StartsWith("購入品", c(1))
-            Assert.Equal(If(c(0) = "評価前", Color.Red, Color.Gray), Ui.Get(Function() f.DataGridView1.Item(0, r).Style.ForeColor))
+            Assert.Equal(If(c(0) = "評価前", Color.Red, Color.Gray), Ui.Get(Function() f.DataGridView1.Item(0, row).Style.ForeColor))
         Next
         f = TradeList(Function() F1.販売取引リストToolStripMenuItem)
         Assert.Equal("落札者", Ui.Get(Function() f.DataGridView1.Columns(3).Name))

@@ -208,6 +208,7 @@ Namespace Mono.WebKit
                 Console.Error.WriteLine("mono-webkit: no scripts in this engine: " & script)
                 Return Nothing
             End If
+            Browser.Trace("InvokeMember " & m.Groups(1).Value & " on " & target.TagName & " " & target.Attr("name"))
             Select Case m.Groups(1).Value.ToLowerInvariant()
                 Case "submit"
                     If target.Tag = "form" Then

@@ -22,6 +22,18 @@ Namespace Mono.WebKit
         ' Navigate or LoadStarted (see Reload).
         Private monoReady As Boolean
 
+        ' MONO_WEBKIT_TRACE=1 writes each load, each InvokeMember and each completion to stderr.
+        Private Shared ReadOnly Tracing As Boolean = Environment.GetEnvironmentVariable("MONO_WEBKIT_TRACE") = "1"
+        Private Shared traceCount As Integer
+
+        Friend Sub Trace(text As String)
+            If Not Tracing Then Return
+            traceCount += 1
+            Dim f As WF.Form = If(host Is Nothing, Nothing, host.FindForm())
+            Console.Error.WriteLine("mono-webkit[" & traceCount & " " & Now.ToString("HH:mm:ss.fff") & " " &
+                                    If(f Is Nothing, "?", f.Name) & "]: " & text)
+        End Sub
+
         Private Shared ReadOnly ReadyField As Reflection.FieldInfo =
             GetType(WF.WebBrowserBase).GetField("documentReady", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
@@ -45,6 +57,7 @@ Namespace Mono.WebKit
                 Report("Navigating", ex)
             End Try
             If gen <> loadGen OrElse closed Then Return
+            Trace(req.Method & " " & req.Url)
             monoReady = False
             SetStatus("読み込み中: " & req.Url)
             System.Threading.ThreadPool.QueueUserWorkItem(
@@ -72,6 +85,7 @@ Namespace Mono.WebKit
             SetStatus("完了")
             RenderNow()
             monoReady = True
+            Trace("DocumentCompleted " & d.Url & " (" & d.Title & ")")
             ' As with the browser on Windows, an exception thrown by a DocumentCompleted
             ' handler stops at the engine and the next load goes on.
             Try
@@ -79,6 +93,7 @@ Namespace Mono.WebKit
             Catch ex As System.Exception
                 Report("DocumentCompleted", ex)
             End Try
+            Trace("DocumentCompleted handler returned: " & d.Url)
         End Sub
 
         Private Shared Sub Report(what As String, ex As System.Exception)
