@@ -9,7 +9,7 @@ Namespace Mono.WebKit
 
         Friend ReadOnly Browser As Engine
         Friend ReadOnly Hap As HtmlAgilityPack.HtmlDocument
-        Private ReadOnly address As String
+        Private ReadOnly docUrl As String
         Private ReadOnly charsetName As String
         Private ReadOnly wrappers As New Dictionary(Of HtmlNode, Elem)
         Private allCache As List(Of Elem)
@@ -25,7 +25,7 @@ Namespace Mono.WebKit
         Private Sub New(engine As Engine, url As String, hap As HtmlAgilityPack.HtmlDocument, charset As String)
             Me.Browser = engine
             Me.Hap = hap
-            Me.address = url
+            Me.docUrl = url
             Me.charsetName = charset
             OwnerDoc = Me
             Node = hap.DocumentNode
@@ -70,8 +70,8 @@ Namespace Mono.WebKit
         Friend ReadOnly Property BaseUrl As String
             Get
                 Dim b As Elem = AllElements().FirstOrDefault(Function(e) e.Tag = "base" AndAlso Not String.IsNullOrEmpty(e.Attr("href")))
-                If b Is Nothing Then Return address
-                Return Http.Resolve(address, b.Attr("href").Trim())
+                If b Is Nothing Then Return docUrl
+                Return Http.Resolve(docUrl, b.Attr("href").Trim())
             End Get
         End Property
 
@@ -109,7 +109,7 @@ Namespace Mono.WebKit
             ElseIf (target.Tag = "a" OrElse target.Tag = "area") AndAlso Not String.IsNullOrEmpty(target.Attr("href")) Then
                 Dim href As String = target.GetAttribute("href")
                 If Not href.StartsWith("javascript:", StringComparison.OrdinalIgnoreCase) Then
-                    Browser.StartLoad(New PageRequest(href, "GET", Nothing, Nothing, address))
+                    Browser.StartLoad(New PageRequest(href, "GET", Nothing, Nothing, docUrl))
                 End If
             End If
         End Sub
@@ -152,7 +152,7 @@ Namespace Mono.WebKit
             Next
 
             Dim action As String = form.Attr("action")
-            action = If(String.IsNullOrEmpty(action), address, Http.Resolve(BaseUrl, action.Trim()))
+            action = If(String.IsNullOrEmpty(action), docUrl, Http.Resolve(BaseUrl, action.Trim()))
             Dim method As String = If(form.Attr("method"), "get").Trim().ToUpperInvariant()
             Dim enctype As String = If(form.Attr("enctype"), "").Trim().ToLowerInvariant()
 
@@ -167,14 +167,14 @@ Namespace Mono.WebKit
                     Next
                     sb.Append("--").Append(boundary).Append("--").Append(vbCrLf)
                     Browser.StartLoad(New PageRequest(action, "POST", Encoding.UTF8.GetBytes(sb.ToString()),
-                                                     "multipart/form-data; boundary=" & boundary, address))
+                                                     "multipart/form-data; boundary=" & boundary, docUrl))
                 Else
                     Browser.StartLoad(New PageRequest(action, "POST", Encoding.UTF8.GetBytes(UrlEncoded(fields)),
-                                                     "application/x-www-form-urlencoded", address))
+                                                     "application/x-www-form-urlencoded", docUrl))
                 End If
             Else
                 Dim target As String = New Uri(action).GetLeftPart(UriPartial.Path) & "?" & UrlEncoded(fields)
-                Browser.StartLoad(New PageRequest(target, "GET", Nothing, Nothing, address))
+                Browser.StartLoad(New PageRequest(target, "GET", Nothing, Nothing, docUrl))
             End If
         End Sub
 
@@ -201,6 +201,7 @@ Namespace Mono.WebKit
         ' ---- IDocument ----
 
         Public Function InvokeScript(script As String) As String Implements IDocument.InvokeScript
+            Alive()
             Dim target As Elem = LastAsker
             LastAsker = Nothing
             Dim m As Match = Regex.Match(If(script, ""), "^\s*eval\s*\(\s*'([A-Za-z_$][\w$]*)\((.*)\)'\s*\)\s*;?\s*$", RegexOptions.Singleline)
@@ -233,15 +234,35 @@ Namespace Mono.WebKit
 
         Public ReadOnly Property Url As String Implements IDocument.Url
             Get
-                Return address
+                Alive()
+                Return docUrl
+            End Get
+        End Property
+
+        Friend ReadOnly Property Address As String
+            Get
+                Return docUrl
+            End Get
+        End Property
+
+        Friend ReadOnly Property TitleText As String
+            Get
+                Dim t As Elem = AllElements().FirstOrDefault(Function(e) e.Tag = "title")
+                If t Is Nothing Then Return ""
+                Return TextOut.Collapse(HtmlEntity.DeEntitize(t.Node.InnerText)).Trim()
+            End Get
+        End Property
+
+        Friend ReadOnly Property BodyElem As Elem
+            Get
+                Return If(AllElements().FirstOrDefault(Function(e) e.Tag = "body"), Root)
             End Get
         End Property
 
         Public Property Title As String Implements IDocument.Title
             Get
-                Dim t As Elem = AllElements().FirstOrDefault(Function(e) e.Tag = "title")
-                If t Is Nothing Then Return ""
-                Return TextOut.Collapse(HtmlEntity.DeEntitize(t.Node.InnerText)).Trim()
+                Alive()
+                Return TitleText
             End Get
             Set(value As String)
                 Throw New NotSupportedException()
@@ -250,19 +271,21 @@ Namespace Mono.WebKit
 
         Public ReadOnly Property Body As IElement Implements IDocument.Body
             Get
-                Dim b As Elem = AllElements().FirstOrDefault(Function(e) e.Tag = "body")
-                Return If(b, Root)
+                Alive()
+                Return BodyElem
             End Get
         End Property
 
         Public ReadOnly Property DocumentElement As IElement Implements IDocument.DocumentElement
             Get
+                Alive()
                 Return Root
             End Get
         End Property
 
         Public ReadOnly Property Forms As IElementCollection Implements IDocument.Forms
             Get
+                Alive()
                 Return New ElemList(AllElements().Where(Function(e) e.Tag = "form"))
             End Get
         End Property
@@ -286,6 +309,7 @@ Namespace Mono.WebKit
         End Property
 
         Public Function GetElementById(id As String) As IElement Implements IDocument.GetElementById
+            Alive()
             ' Like the browser on Windows, an element named so is found when none has that id.
             If String.IsNullOrEmpty(id) Then Return Nothing
             Return If(AllElements().FirstOrDefault(Function(e) e.Attr("id") = id),
@@ -293,13 +317,14 @@ Namespace Mono.WebKit
         End Function
 
         Public Function GetElementsByTagName(name As String) As IElementCollection Implements IDocument.GetElementsByTagName
+            Alive()
             Dim t As String = If(name, "").ToLowerInvariant()
             Return New ElemList(AllElements().Where(Function(e) t = "*" OrElse e.Tag = t))
         End Function
 
         Public Property Cookie As String Implements IDocument.Cookie
             Get
-                Return Http.Cookies.GetCookieHeader(New Uri(address))
+                Return Http.Cookies.GetCookieHeader(New Uri(docUrl))
             End Get
             Set(value As String)
                 Throw New NotSupportedException()
@@ -308,7 +333,7 @@ Namespace Mono.WebKit
 
         Public ReadOnly Property Domain As String Implements IDocument.Domain
             Get
-                Return New Uri(address).Host
+                Return New Uri(docUrl).Host
             End Get
         End Property
 

@@ -12,6 +12,10 @@ Namespace Mono.WebKit
         Friend OwnerDoc As Doc
         Friend Node As HtmlNode
 
+        Protected Sub Alive()
+            OwnerDoc.Browser.CheckAlive()
+        End Sub
+
         Public Overridable ReadOnly Property Owner As IDocument Implements INode.Owner
             Get
                 Return OwnerDoc

@@ -199,6 +199,7 @@ Namespace Mono.WebKit
 
         Public ReadOnly Property All As IElementCollection Implements IElement.All
             Get
+                Alive()
                 If Me Is OwnerDoc.Root Then Return New ElemList(OwnerDoc.AllElements())
                 Return New ElemList(Descendants())
             End Get
@@ -211,6 +212,7 @@ Namespace Mono.WebKit
         End Property
 
         Public Function GetElementsByTagName(name As String) As IElementCollection Implements IElement.GetElementsByTagName
+            Alive()
             Dim t As String = If(name, "").ToLowerInvariant()
             Return New ElemList(Descendants().Where(Function(e) t = "*" OrElse e.Tag = t))
         End Function
@@ -218,6 +220,7 @@ Namespace Mono.WebKit
         ''' <summary>The element's text; Nothing when it has none. Set on a field, it is its value.</summary>
         Public Property InnerText As String Implements IElement.InnerText
             Get
+                Alive()
                 Dim t As String
                 Select Case Tag
                     Case "input"
@@ -230,6 +233,7 @@ Namespace Mono.WebKit
                 Return If(t = "", Nothing, t)
             End Get
             Set(value As String)
+                Alive()
                 Select Case Tag
                     Case "input", "textarea"
                         SetValue(value)
@@ -243,6 +247,7 @@ Namespace Mono.WebKit
 
         Public Property InnerHTML As String Implements IElement.InnerHTML
             Get
+                Alive()
                 Return Node.InnerHtml
             End Get
             Set(value As String)
@@ -275,12 +280,14 @@ Namespace Mono.WebKit
         End Property
 
         Public Function HasAttribute(name As String) As Boolean Implements IElement.HasAttribute
+            Alive()
             Return Node.Attributes.Contains(If(name, "").ToLowerInvariant())
         End Function
 
         ''' <summary>An attribute as the browser on Windows gives it: "" when missing, links absolute,
         ''' and a field's value, check or selection as it is now.</summary>
         Public Function GetAttribute(name As String) As String Implements IElement.GetAttribute
+            Alive()
             Dim n As String = If(name, "").ToLowerInvariant()
             Select Case n
                 Case "value"
@@ -304,6 +311,7 @@ Namespace Mono.WebKit
         End Function
 
         Public Sub SetAttribute(name As String, value As String) Implements IElement.SetAttribute
+            Alive()
             Dim n As String = If(name, "").ToLowerInvariant()
             Select Case n
                 Case "selectedindex"

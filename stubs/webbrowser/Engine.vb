@@ -77,7 +77,7 @@ Namespace Mono.WebKit
             If gen <> loadGen OrElse closed Then Return
             current = d
             Try
-                RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(d.Url))
+                RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(d.Address))
             Catch ex As System.Exception
                 Report("Navigated", ex)
             End Try
@@ -85,15 +85,15 @@ Namespace Mono.WebKit
             SetStatus("完了")
             RenderNow()
             monoReady = True
-            Trace("DocumentCompleted " & d.Url & " (" & d.Title & ")")
+            Trace("DocumentCompleted " & d.Address & " (" & d.TitleText & ")")
             ' As with the browser on Windows, an exception thrown by a DocumentCompleted
             ' handler stops at the engine and the next load goes on.
             Try
-                RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(d.Url))
+                RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(d.Address))
             Catch ex As System.Exception
                 Report("DocumentCompleted", ex)
             End Try
-            Trace("DocumentCompleted handler returned: " & d.Url)
+            Trace("DocumentCompleted handler returned: " & d.Address)
         End Sub
 
         Private Shared Sub Report(what As String, ex As System.Exception)
@@ -160,6 +160,13 @@ Namespace Mono.WebKit
             loadGen += 1
         End Sub
 
+        ''' <summary>After the control is disposed its pages throw ObjectDisposedException, as
+        ''' WebBrowser.Document does on Windows; Mono's WebBrowser keeps handing out the last
+        ''' document without asking the engine.</summary>
+        Friend Sub CheckAlive()
+            If closed Then Throw New ObjectDisposedException("WebBrowser")
+        End Sub
+
         Public Sub FocusIn(focus As FocusOption)
         End Sub
 
@@ -212,7 +219,7 @@ Namespace Mono.WebKit
 
         Public Sub Go(url As String) Implements INavigation.Go
             monoReady = False
-            StartLoad(New PageRequest(Http.Normalize(url), "GET", Nothing, Nothing, If(current Is Nothing, Nothing, current.Url)))
+            StartLoad(New PageRequest(Http.Normalize(url), "GET", Nothing, Nothing, If(current Is Nothing, Nothing, current.Address)))
         End Sub
 
         Public Sub Go(url As String, flags As LoadFlags) Implements INavigation.Go

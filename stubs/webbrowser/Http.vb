@@ -25,9 +25,8 @@ Namespace Mono.WebKit
     Friend Module Http
 
         Friend ReadOnly Cookies As New CookieContainer()
-        Private ReadOnly Hosts As Dictionary(Of String, String) = ReadHosts()
-
-        Private Function ReadHosts() As Dictionary(Of String, String)
+        ''' <summary>The host mapping, read from the environment at each request.</summary>
+        Private Function Hosts() As Dictionary(Of String, String)
             Dim map As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             Dim setting As String = Environment.GetEnvironmentVariable("MONO_WEBKIT_HOSTS")
             If String.IsNullOrEmpty(setting) Then Return map
@@ -59,13 +58,13 @@ Namespace Mono.WebKit
 
         Private Function MapUri(u As Uri) As Uri
             Dim address As String = Nothing
-            If Hosts.TryGetValue(u.Host, address) Then Return New Uri("http://" & address & u.PathAndQuery)
+            If Hosts().TryGetValue(u.Host, address) Then Return New Uri("http://" & address & u.PathAndQuery)
             Return u
         End Function
 
         ''' <summary>A redirect to a mapped address is taken as one to the host it stands for.</summary>
         Private Function Unmap(target As Uri, from As Uri) As Uri
-            For Each kv As KeyValuePair(Of String, String) In Hosts
+            For Each kv As KeyValuePair(Of String, String) In Hosts()
                 If String.Equals(target.Authority, kv.Value, StringComparison.OrdinalIgnoreCase) Then
                     Return New Uri(from.Scheme & "://" & kv.Key & target.PathAndQuery & target.Fragment)
                 End If

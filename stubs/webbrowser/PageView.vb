@@ -26,8 +26,8 @@ Namespace Mono.WebKit
         End Sub
 
         Friend Sub ShowPage(d As Doc)
-            page.Text = d.Title & vbCrLf & d.Url & vbCrLf & New String("-"c, 40) & vbCrLf &
-                        TextOut.Extract(DirectCast(d.Body, Elem), True)
+            page.Text = d.TitleText & vbCrLf & d.Address & vbCrLf & New String("-"c, 40) & vbCrLf &
+                        TextOut.Extract(d.BodyElem, True)
             If d Is shown Then Return
             shown = d
             For Each c As WF.Control In buttons.Controls.Cast(Of WF.Control)().ToList()
