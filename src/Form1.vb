@@ -481,11 +481,10 @@ err1:
 
         RemoveHandler Me.TextEditCtrl.KeyPress, AddressOf TextEditCtrl_KeyPress
 
-        ' Char.IsNumber receives the cell value converted to a Char, so only the first character
-        ' is tested. TextEditCtrl_KeyPress limits what can be typed to digits. Accepted prices run
-        ' from 1 to 9999999 yen.
+        ' The whole cell value must be digits: TextEditCtrl_KeyPress limits what can be typed to
+        ' digits, but pasted text is not filtered. Accepted prices run from 1 to 9999999 yen.
         If DataGridView1.CurrentRow.Cells(3).Value <> "" Then   '再出品価格が空でなかったら
-            If Char.IsNumber(DataGridView1.CurrentRow.Cells(3).Value) = True Then   '数字であれば
+            If System.Text.RegularExpressions.Regex.IsMatch(DataGridView1.CurrentRow.Cells(3).Value, "^[0-9]+$") = True Then   '数字であれば
                 If DataGridView1.CurrentRow.Cells(3).Value < 1 Then   '1円以下なら
                     MsgBox("1円以上の金額を入力してください。", MsgBoxStyle.Exclamation, "メッセージ")
                     DataGridView1.CurrentRow.Cells(3).Value = ""
@@ -503,7 +502,7 @@ err1:
         ' is compared with the end price instead. Exit Sub after a range error skips that
         ' comparison.
         If DataGridView1.CurrentRow.Cells(6).Value <> "" Then   '即決価格が空でなかったら
-            If Char.IsNumber(DataGridView1.CurrentRow.Cells(6).Value) = True Then   '数字であれば
+            If System.Text.RegularExpressions.Regex.IsMatch(DataGridView1.CurrentRow.Cells(6).Value, "^[0-9]+$") = True Then   '数字であれば
                 If DataGridView1.CurrentRow.Cells(6).Value < 1 Then   '1円以下なら
                     MsgBox("1円以上の金額を入力してください。", MsgBoxStyle.Exclamation, "メッセージ")
                     DataGridView1.CurrentRow.Cells(6).Value = ""
@@ -672,7 +671,7 @@ err1:
     ''' </summary>
     Private Function price_check(ByVal price As String)
 
-        If Char.IsNumber(CChar(price)) = True Then   '数字であれば
+        If System.Text.RegularExpressions.Regex.IsMatch(price, "^[0-9]+$") = True Then   '数字であれば
             If CDbl(price) < 1 Then   '1円以下なら
                 MsgBox("1円以上の金額を入力してください。", MsgBoxStyle.Exclamation, "メッセージ")
                 Return 1

@@ -101,7 +101,8 @@ Public Class MainFormTests
                        ({"", "", "再出品価格、即決価格が入力されていません。"}),
                        ({"0", "", "1円以上の金額を入力してください。"}),
                        ({"10000000", "", "9999999円以下の金額を入力してください。"}),
-                       ({"5", "x", "数値を入力してください。"})}
+                       ({"5", "x", "数値を入力してください。"}),
+                       ({"1a", "", "数値を入力してください。"})}
             Ui.Post(Sub()
                         F1.TextBox1.Text = c(0)
                         F1.TextBox2.Text = c(1)
@@ -145,6 +146,9 @@ Public Class MainFormTests
         Assert.Equal("", Cell(3, 0))
         EditCell(6, 0, "1")
         Assert.Equal("即決価格が終了価格より小さいです。", Ui.Answer())
+        Assert.Equal("", Cell(6, 0))
+        EditCell(6, 0, "1,200円")
+        Assert.Equal("数値を入力してください。", Ui.Answer())
         Assert.Equal("", Cell(6, 0))
         EditCell(3, 0, "700")
         Ui.WaitFor(Function() Not F1.DataGridView1.IsCurrentCellInEditMode)

@@ -26,6 +26,9 @@ Public Class SiteJobsTests
                    ' The 80 yen item keeps its end price and gets an auto count: the site refuses it.
                    grid.Item(3, rows(2)).Value = ""
                    grid.Item(6, rows(2)).Value = ""
+                   ' 終了品04 has no auto count and no buy-now price: the site's 3 and its buy-now price stay.
+                   grid.Item(6, rows(4)).Value = ""
+                   grid.Item(8, rows(4)).Value = ""
                    F1.ComboBox1.SelectedIndex = 2
                    F1.ComboBox2.SelectedIndex = 13
                    F1.ComboBox3.SelectedIndex = 1
@@ -45,8 +48,9 @@ Public Class SiteJobsTests
             Else
                 Assert.Contains("<td>出品中</td>", page)
                 Assert.Contains("<td>1,500円</td>", page)
-                Assert.Contains("<td>3,000円</td>", page)
-                Assert.Contains("<td>2回</td>", page)
+                Dim kept As Boolean = page.Contains("終了品04")
+                Assert.Contains(If(kept, "<td>4,000円</td>", "<td>3,000円</td>"), page)
+                Assert.Contains(If(kept, "<td>3回</td>", "<td>2回</td>"), page)
                 Assert.Contains("<td>" & ends, page)
                 Assert.Contains("<td>新品、未使用</td>", page)
             End If
@@ -61,6 +65,7 @@ Public Class SiteJobsTests
         Dim grid As DataGridView = Ui.Get(Function() F1.DataGridView1)
         Dim rows() As Integer = {Row(grid, "終了品06"), Row(grid, "終了品07"), Row(grid, "終了品08")}
         SaveSetting("rembok", "setting", "s_stop", "1")
+        SaveSetting("rembok", "setting", "s_sokketu", "1")
         Ui.Run(Sub() get_setting_registry())
         Try
             MainFormTests.SelectRows(rows(0))
@@ -74,10 +79,13 @@ Public Class SiteJobsTests
             Threading.Thread.Sleep(3000)
             Assert.False(Ui.Get(Function() f.Button1.Visible))
             Assert.Contains("確認", Ui.Get(Function() f.WebBrowser1.Document.Title))
+            ' 終了品06 had a buy-now price and its row has none: s_sokketu empties it.
+            Assert.Contains("<th>即決価格</th><td>なし</td>", Ui.Get(Function() f.WebBrowser1.Document.Body.InnerHtml))
             Assert.Contains("<td>終了</td>", ItemPage(Ui.Get(Function() CStr(F1.ListBox4.Items(0)))))
             Ui.Run(Sub() f.Close())
         Finally
             DeleteSetting("rembok", "setting", "s_stop")
+            DeleteSetting("rembok", "setting", "s_sokketu")
             Ui.Run(Sub() get_setting_registry())
         End Try
         Ui.Run(Sub() hyoukaflg = False)

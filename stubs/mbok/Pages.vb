@@ -207,7 +207,7 @@ Public Module Pages
         Dim msg As String = ""
         If Not isPost Then
             v = New Specialized.NameValueCollection()
-            v("pri") = CStr(it.Price) : v("upri") = ""
+            v("pri") = CStr(it.Price) : v("upri") = If(it.BuyNow > 0, CStr(it.BuyNow), "") : v("retry_init") = "3"
             Return RelistForm(sess, it, v, "")
         End If
         v = RelistValues(f, msg)

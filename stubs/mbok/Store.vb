@@ -62,6 +62,7 @@ Public Module Store
                 Case "ended"
                     Dim it As New Item With {.Id = f(1), .Owner = f(2), .Title = f(3), .Price = CInt(f(4)), .EndTime = ParseDate(f(5)), .Condition = "目立った傷や汚れなし"}
                     If f.Length > 6 AndAlso f(6) <> "" Then it.Condition = f(6)
+                    If f.Length > 7 AndAlso f(7) <> "" Then it.BuyNow = CInt(f(7))
                     Ended.Add(it)
                 Case "running"
                     Dim it As New Item With {.Id = f(1), .Owner = f(2), .Title = f(3), .Price = CInt(f(4)), .EndTime = ParseEnd(f(6), started), .Bids = CInt(f(7)), .Condition = "目立った傷や汚れなし"}

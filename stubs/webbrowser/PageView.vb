@@ -1,6 +1,7 @@
 ' Stand-in for the browser engine (not a real browser): the plain view of a page, shown inside
 ' the WebBrowser control. It shows the title, address and text of the page with each form field
-' as "name: value", and a button for each submit control of the page, which submits its form.
+' as "name: value", and above it a button for each submit control of the page, which submits its
+' form (above, as the window's own status strip may cover the bottom of the control).
 Namespace Mono.WebKit
 
     Friend Class PageView
@@ -17,7 +18,7 @@ Namespace Mono.WebKit
             page.ScrollBars = WF.ScrollBars.Vertical
             page.BackColor = Drawing.SystemColors.Window
             page.Dock = WF.DockStyle.Fill
-            buttons.Dock = WF.DockStyle.Bottom
+            buttons.Dock = WF.DockStyle.Top
             buttons.AutoSize = True
             buttons.AutoSizeMode = WF.AutoSizeMode.GrowAndShrink
             buttons.WrapContents = True
