@@ -541,11 +541,11 @@ err1:
 
         Dim i As Integer
         Dim m1 As System.Text.RegularExpressions.Match
-        ' This captures yen amounts written directly between tags, e.g. ">1,200円<" gives "1,200円".
-        ' Every such amount on the page is taken in page order, including any that do not belong
-        ' to an item.
+        ' This captures yen amounts that fill a table cell, e.g. ">1,200円</td>" gives "1,200円", so
+        ' a title such as "1,000円" is not taken. They are stored in page order, up to the 30 that
+        ' fin_kingaku holds.
         Dim r1 As New System.Text.RegularExpressions.Regex( _
-            "\>([0-9,]+円)\<", _
+            "\>([0-9,]+円)\</td>", _
             System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Compiled)
         Dim ms1 As System.Text.RegularExpressions.MatchCollection
         Dim mc1 As Integer
@@ -558,6 +558,7 @@ err1:
 
         i = 0
         For Each m1 In ms1
+            If i > UBound(fin_kingaku) Then Exit For
             tmp1 = m1.Groups(1).Value
             fin_kingaku(i) = tmp1
 
@@ -571,7 +572,7 @@ err1:
         Dim i As Integer
         Dim m1 As System.Text.RegularExpressions.Match
         ' This captures a table cell holding digits, a slash and digits. Matches are stored in
-        ' page order, the same way as fin_kingaku.
+        ' page order, up to 30, the same way as fin_kingaku.
         Dim r1 As New System.Text.RegularExpressions.Regex( _
             ">([0-9]+/[0-9]+)</td>", _
             System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Compiled)
@@ -586,6 +587,7 @@ err1:
 
         i = 0
         For Each m1 In ms1
+            If i > UBound(fin_day) Then Exit For
             tmp1 = m1.Groups(1).Value
             fin_day(i) = tmp1
 

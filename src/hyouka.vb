@@ -3,11 +3,13 @@ Public Class hyouka
     Dim tmp_score As Integer
 
     ''' <summary>
-    ''' Runs on every completed document, so each page load refills the rating form.
+    ''' Runs on every completed document, so each page load refills the rating form; a page
+    ''' without score elements, such as the one after the rating is sent, is left as it is.
     ''' </summary>
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
         ' torihikiflg 0 uses the k_ settings and 1 the h_ settings; any other value leaves the
         ' page untouched.
+        If WebBrowser1.Document.All.GetElementsByName("score").Count = 0 Then Exit Sub
         If torihikiflg = 0 Then
             ' The saved score is an index into the elements named "score", so "0" checks the first
             ' one.

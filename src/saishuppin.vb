@@ -34,7 +34,8 @@ Public Class saishuppin
             End If
 
             ' Case 0 fills the input page and clicks submit, and case 1 submits the next page;
-            ' either way the next step is set before the following page loads.
+            ' either way the next step is set before the following page loads. Step 2 leaves the
+            ' page that loads during the wait after case 1 alone.
             Select Case proc_num
                 Case 0
                     WebBrowser1.Visible = True
@@ -73,6 +74,7 @@ Public Class saishuppin
                 Case 1
                     If s_checkstop = 0 Then
 
+                        proc_num = 2
                         WebBrowser1.Document.Forms(2).InvokeMember("submit")
                         shuppin_wait2()
                         shuppinflg = True

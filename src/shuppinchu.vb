@@ -87,8 +87,10 @@ Public Class shuppinchu
         Else
             'ログイン画面だった場合
             If WebBrowser1.Document.Title.Contains("ログイン") Then
+                loading.Close()
                 MsgBox("メイン画面から再度ログインしてください。", vbExclamation, "メッセージ")
                 Me.Close()
+                Exit Function
             Else
                 pagehtml = WebBrowser1.Document.Body.InnerHtml
                 kingaku_kensaku()
@@ -126,13 +128,15 @@ Public Class shuppinchu
     Private Function kingaku_kensaku() As Integer
         Dim n As Integer = 0
         Dim m As Match
-        ' Captures text standing alone between tags, e.g. ">1,200円<" gives "1,200円".
-        Dim reg As Regex = New Regex("\>([0-9,]+円)\<", RegexOptions.IgnoreCase Or RegexOptions.Compiled)  '正規表現
+        ' Captures a table cell that ends in 円, e.g. ">1,200円</td>" gives "1,200円", so a title
+        ' such as "500円" is not taken; at most 30 are kept.
+        Dim reg As Regex = New Regex("\>([0-9,]+円)\</td>", RegexOptions.IgnoreCase Or RegexOptions.Compiled)  '正規表現
         Dim ms As MatchCollection = reg.Matches(pagehtml)                '同じ文字列が複数存在する場合
         Dim count As Integer = ms.Count
         Dim groupString As String
         n = 0
         For Each m In ms                      '一致した文字列
+            If n > UBound(kingaku) Then Exit For
             groupString = m.Groups(1).Value  '正規表現で（）で抽出した文字列
             kingaku(n) = groupString         'メモリデータ
             n = n + 1

@@ -29,13 +29,15 @@ Public Class torihiki_list
         Dim i, j As Integer
         Dim tr_title, torihiki_url, tr8_url As String
         ' The re-authentication page opens h_saininshou; a login page means the session has ended,
-        ' so this form closes.
+        ' so the loading window and this form close.
         If WebBrowser1.Document.Title.Contains("パスワード再認証") Then
             h_saininshou.Show()
         Else
             If WebBrowser1.Document.Title.Contains("ログイン") Then
+                loading.Close()
                 MsgBox("メイン画面から再度ログインしてください。", MsgBoxStyle.Exclamation, "メッセージ")
                 Me.Close()
+                Exit Function
             Else
                 pagehtml = WebBrowser1.Document.Body.InnerHtml
                 hyouka_kensaku()
@@ -158,14 +160,16 @@ Public Class torihiki_list
     Private Function kingaku_kensaku() As Integer
         Dim i As Integer
         Dim matche As System.Text.RegularExpressions.Match
-        ' Picks text between tags that ends in 円, e.g. ">1,200円<" gives "1,200円".
-        Dim reg As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("\>([0-9,]+円)\<", _
+        ' Picks a table cell that ends in 円, e.g. ">1,200円</td>" gives "1,200円", so a title such
+        ' as "1,000円" is not taken; at most 30 are kept.
+        Dim reg As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("\>([0-9,]+円)\</td>", _
                                                                                                    System.Text.RegularExpressions.RegexOptions.IgnoreCase + _
                                                                                                    System.Text.RegularExpressions.RegexOptions.Compiled)
         Dim matches As System.Text.RegularExpressions.MatchCollection = reg.Matches(pagehtml)
         Dim matchNum As Integer = matches.Count
         i = 0
         For Each matche In matches
+            If i > UBound(kingaku) Then Exit For
             Dim matches_pick As String
             matches_pick = matche.Groups(1).Value
             kingaku(i) = matches_pick
@@ -258,12 +262,13 @@ On Error GoTo ERRORMSG
             ElseIf torihikiflg = 1 Then
                 strm.WriteLine("評価,タイトル,落札額,落札者")
             End If
-            ' Only the four visible columns are written; each field is wrapped in double quotes.
+            ' Only the four visible columns are written; each field is wrapped in double quotes,
+            ' and quotes inside the title and the other party are doubled, e.g. a"b becomes "a""b".
             For line = 0 To all_tori_num - 1
                 strm.WriteLine("""" & DataGridView1.Rows.Item(line).Cells(0).Value & """" & "," & _
-                                       """" & DataGridView1.Rows.Item(line).Cells(1).Value & """" & "," & _
+                                       """" & Replace(CStr(DataGridView1.Rows.Item(line).Cells(1).Value), """", """""") & """" & "," & _
                                        """" & DataGridView1.Rows.Item(line).Cells(2).Value & """" & "," & _
-                                       """" & DataGridView1.Rows.Item(line).Cells(3).Value & """")
+                                       """" & Replace(CStr(DataGridView1.Rows.Item(line).Cells(3).Value), """", """""") & """")
             Next
 
             strm.Close()

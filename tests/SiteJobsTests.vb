@@ -34,9 +34,12 @@ Public Class SiteJobsTests
                    F1.ComboBox3.SelectedIndex = 1
                End Sub)
         MainFormTests.SelectRows(rows)
+        Ui.HandlerErrors()
         Ui.Post(Sub() F1.Button2.PerformClick())
         Assert.StartsWith("評価版のため再出品数に制限があります。", Ui.Answer())
         Assert.Equal("選択したアイテムの再出品が全て終了しました。", Ui.AnswerAfterReauth(Of saininshou)(Function(f) f.Button1))
+        ' The page after the confirm page is not submitted again.
+        Assert.Equal("", Ui.HandlerErrors())
         Dim queue() As String = Ui.Get(Function() F1.ListBox4.Items.Cast(Of String).ToArray())
         Assert.Equal(6, queue.Length)
         Assert.Equal(5, Ui.Get(Function() shuppinnum))
@@ -103,6 +106,17 @@ Public Class SiteJobsTests
         Assert.True(Ui.Get(Function() hyoukaflg))
     End Sub
 
+    ' The session ends while list window f is open: its reload gets the login page, and the
+    ' window and the loading window close.
+    Private Shared Sub ReloadAfterLogOut(f As Form, reload As Button)
+        MainFormTests.LogOut()
+        Ui.HandlerErrors()
+        Ui.Post(Sub() reload.PerformClick())
+        Assert.Equal("メイン画面から再度ログインしてください。", Ui.Answer())
+        Ui.WaitFor(Function() f.IsDisposed AndAlso Not Application.OpenForms.OfType(Of loading).Any(Function(l) l.Visible), 10)
+        Assert.Equal("", Ui.HandlerErrors())
+    End Sub
+
     ' Opens リスト表示 > 出品中アイテムリスト and waits until every page is read.
     Private Shared Function RunningList() As shuppinchu
         App.LoggedIn()
@@ -121,6 +135,9 @@ Public Class SiteJobsTests
             Dim titles = Regex.Matches(html, "_i\?i=\d+"">([^<]+)<").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToList()
             Assert.True(titles.Count > 30)
             Assert.Equal(titles, Ui.Get(Function() f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToList()))
+            ' The title "500円" is no price.
+            Assert.Equal(Regex.Matches(html, "<td>([0-9,]+円)</td>").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToList(),
+                         Ui.Get(Function() f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)).ToList()))
             Dim r2 As Integer = Row(f.DataGridView1, "出品中02")
             Assert.Equal("2,020円", Ui.Get(Function() CStr(f.DataGridView1.Item(2, r2).Value)))
             Assert.Matches("^\d+(日|時間|分)$", Ui.Get(Function() CStr(f.DataGridView1.Item(3, r2).Value)))
@@ -147,6 +164,7 @@ Public Class SiteJobsTests
             Assert.Equal(titles.Count + 1, lines.Length)
             Assert.StartsWith("""1"",""" & titles(0) & """,""", lines(1))
             IO.File.Delete(file)
+            ReloadAfterLogOut(f, Ui.Get(Function() f.Button2))
         Finally
             Ui.Run(Sub() f.Close())
         End Try
@@ -199,14 +217,16 @@ Public Class SiteJobsTests
         Assert.Equal({"モバペイ支払前", "購入品31", "531円", "出品者31"}, Cells(f, 30))
         For r As Integer = 0 To 31
             Dim c() As String = Cells(f, r), row As Integer = r
-            Assert.StartsWith("購入品", c(1))
+            ' The title "1,000円" is no price.
+            Assert.Equal(If(r = 8, "1,000円", "購入品" & (r + 1).ToString("00")), c(1))
+            Assert.Equal(501 + r & "円", c(2))
             Assert.Equal(If(c(0) = "評価前", Color.Red, Color.Gray), Ui.Get(Function() f.DataGridView1.Item(0, row).Style.ForeColor))
         Next
         f = TradeList(Function() F1.販売取引リストToolStripMenuItem)
         Assert.Equal("落札者", Ui.Get(Function() f.DataGridView1.Columns(3).Name))
         Assert.Equal(3, Ui.Get(Function() f.DataGridView1.RowCount))
         Assert.Equal({"評価前", "販売品02", "902円", "落札者02"}, Cells(f, 1))
-        Ui.Run(Sub() f.Close())
+        ReloadAfterLogOut(f, Ui.Get(Function() f.Button1))
     End Sub
 
     <Fact>
@@ -223,6 +243,11 @@ Public Class SiteJobsTests
         Assert.Equal(3, checks.Length)
         Assert.True(checks(1) <> "" And checks(1) <> "False")
         Assert.True(checks(0) = "" Or checks(0) = "False")
+        ' The page after sending the rating has no score to fill.
+        Ui.HandlerErrors()
+        Ui.Run(Sub() h.WebBrowser1.Document.Forms(1).InvokeMember("submit"))
+        Ui.WaitFor(Function() h.WebBrowser1.Document IsNot Nothing AndAlso h.WebBrowser1.Document.Title.Contains("評価完了"))
+        Assert.Equal("", Ui.HandlerErrors())
         Ui.Run(Sub()
                    h.Close()
                    f.Close()

@@ -5,10 +5,35 @@ Imports System.Reflection
 
 Public Module Ui
     Private pump As Control
+    Private ReadOnly reports As New Text.StringBuilder()
+
+    ' Standard error, kept as well where HandlerErrors reads it.
+    Private Class Tee
+        Inherits IO.TextWriter
+        Private ReadOnly out As IO.TextWriter = Console.Error
+        Public Overrides ReadOnly Property Encoding As Text.Encoding = out.Encoding
+        Public Overrides Sub Write(c As Char)
+            out.Write(c)
+            SyncLock reports
+                reports.Append(c)
+            End SyncLock
+        End Sub
+    End Class
+
+    ' What the engine stand-in reported since the last call of exceptions thrown by the
+    ' program's page handlers (a browser swallows them, so the run itself goes on).
+    Function HandlerErrors() As String
+        SyncLock reports
+            Dim s As String = String.Join(vbLf, reports.ToString().Split(CChar(vbLf)).Where(Function(l) l.StartsWith("mono-webkit: exception")))
+            reports.Clear()
+            Return s
+        End SyncLock
+    End Function
 
     ' One STA thread with a message loop runs every form, as the program's own thread does.
     Sub Start()
         If pump IsNot Nothing Then Return
+        Console.SetError(New Tee())
         Dim ready As New Threading.ManualResetEvent(False)
         Dim t As New Threading.Thread(Sub()
                                           pump = New Control()
