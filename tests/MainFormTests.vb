@@ -59,7 +59,7 @@ Public Class MainFormTests
         Dim titles = Text.RegularExpressions.Regex.Matches(html, "_i\?i=\d+"">([^<]+)<").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToList()
         Assert.True(titles.Count > 30)
         Assert.Equal(titles.Count, Ui.Get(Function() F1.DataGridView1.RowCount))
-        ' A title that is a yen amount ("1,000円") is no price: prices and dates stay with their items.
+        ' A title that is a yen amount ("1,000円") is no price: prices stay with their items.
         Dim prices = Text.RegularExpressions.Regex.Matches(html, "<td>([0-9,]+円)</td>").Cast(Of Text.RegularExpressions.Match).ToList()
         For r As Integer = 0 To titles.Count - 1
             Assert.Equal(CStr(r + 1), Cell(0, r))
