@@ -457,8 +457,8 @@ err1:
     '即決価格、再出品価格は数字入力するように制限をかける
     Private Sub TextEditCtrl_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
-        ' colNo is the column recorded by DataGridView1_CellEnter. Columns 2 and 3 are read-only,
-        ' which leaves 3 and 6 as the only price columns the user can edit.
+        ' colNo is the column recorded by DataGridView1_CellEnter. Column 2 is read-only, which
+        ' leaves 3 and 6 as the only price columns the user can edit.
         Select Case colNo
             Case 2, 3, 6
                 Select Case e.KeyChar
@@ -519,12 +519,9 @@ err1:
                         DataGridView1.CurrentRow.Cells(6).Value = ""
                     End If
                 Else   '再出品価格が空の場合
-                    Dim haraimodoshi_kingaku As Object = DataGridView1.CurrentRow.Cells(2).Value
                     ' The end price is stored as shown on the page, so "円" and "," are removed
                     ' before CSng. For example, "1,200円" becomes "1200", which is 1200.
-                    Dim tmp_kingaku1 As Object = haraimodoshi_kingaku.Replace("円", "")
-                    Dim tmp_kingaku2 As Object = tmp_kingaku1.replace(",", "")
-                    If CSng(DataGridView1.CurrentRow.Cells(6).Value) < CSng(tmp_kingaku2) Then
+                    If CSng(DataGridView1.CurrentRow.Cells(6).Value) < CSng(DataGridView1.CurrentRow.Cells(2).Value.Replace("円", "").Replace(",", "")) Then
                         MsgBox("即決価格が終了価格より小さいです。", MsgBoxStyle.Exclamation, "メッセージ")
                         DataGridView1.CurrentRow.Cells(6).Value = ""
                     End If
@@ -548,19 +545,14 @@ err1:
             "\>([0-9,]+円)\</td>", _
             System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Compiled)
         Dim ms1 As System.Text.RegularExpressions.MatchCollection
-        Dim mc1 As Integer
-        Dim tmp1 As String
 
         ' Match オブジェクトの取得
         ms1 = r1.Matches(pagehtml)
 
-        mc1 = ms1.Count
-
         i = 0
         For Each m1 In ms1
             If i > UBound(fin_kingaku) Then Exit For
-            tmp1 = m1.Groups(1).Value
-            fin_kingaku(i) = tmp1
+            fin_kingaku(i) = m1.Groups(1).Value
 
             i = i + 1
         Next
@@ -577,19 +569,14 @@ err1:
             ">([0-9]+/[0-9]+)</td>", _
             System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Compiled)
         Dim ms1 As System.Text.RegularExpressions.MatchCollection
-        Dim mc1 As Integer
-        Dim tmp1 As String
 
         ' Match オブジェクトの取得
         ms1 = r1.Matches(pagehtml)
 
-        mc1 = ms1.Count
-
         i = 0
         For Each m1 In ms1
             If i > UBound(fin_day) Then Exit For
-            tmp1 = m1.Groups(1).Value
-            fin_day(i) = tmp1
+            fin_day(i) = m1.Groups(1).Value
 
             i = i + 1
         Next
@@ -761,27 +748,19 @@ err1:
 
     Private Sub get_finpage_nickname()
 
-        Dim i As Integer
         Dim m1 As System.Text.RegularExpressions.Match
         Dim r1 As New System.Text.RegularExpressions.Regex( _
             "ようこそ(.*)さん", _
             System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Compiled)
         Dim ms1 As System.Text.RegularExpressions.MatchCollection
-        Dim mc1 As Integer
-        Dim tmp1 As String
 
         ' Match オブジェクトの取得
         ms1 = r1.Matches(pagehtml)
 
-        mc1 = ms1.Count
-
-        i = 0
         ' When there are several matches, the last one wins. InnerHtml is HTML-encoded, so "&amp;"
         ' is turned back into "&" before display.
         For Each m1 In ms1
-            tmp1 = m1.Groups(1).Value
-            my_nickname = tmp1
-            i = i + 1
+            my_nickname = m1.Groups(1).Value
         Next
 
         my_nickname = my_nickname.Replace("&amp;", "&")
