@@ -223,7 +223,7 @@ err1:
         If allitemnum = 0 Then
             ToolStripStatusLabel1.Text = "終了アイテムがありません。"
         Else
-            ToolStripStatusLabel1.Text = CStr(allitemnum) & "件の終了アイテムがあります。"
+            ToolStripStatusLabel1.Text = allitemnum & "件の終了アイテムがあります。"
         End If
 
         ' A page is treated as full at 30 rows, and the next page ?p=finpagenum is then loaded.
@@ -232,8 +232,8 @@ err1:
         ' last page holds exactly 30, one more page is requested and ends the loop with 0 rows.
         If rows >= 30 Then
             finpagenum = finpagenum + 1
-            WebBrowser1.Navigate(finpageurl & "?p=" & CStr(finpagenum))
-            ToolStripStatusLabel1.Text = CStr(allitemnum) & "件の終了アイテムがあります。"
+            WebBrowser1.Navigate(finpageurl & "?p=" & finpagenum)
+            ToolStripStatusLabel1.Text = allitemnum & "件の終了アイテムがあります。"
         Else
             loading.Close()
         End If
@@ -402,7 +402,7 @@ err1:
         torihiki_list.Show()
     End Sub
 
-    Private Sub ログインToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ログインToolStripMenuItem.Click
+    Private Sub ログインToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ログインToolStripMenuItem.Click
         Call reload()
     End Sub
 
@@ -679,11 +679,11 @@ err1:
 
     End Function
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         finitemcheck()
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         'コンボボックスの値を保存する
         SaveSetting("rembok", "saishuppin", "day", CStr(ComboBox1.SelectedIndex))
         SaveSetting("rembok", "saishuppin", "time", CStr(ComboBox2.SelectedIndex))

@@ -1,7 +1,7 @@
 Public Class saishuppin
     Private pagehtml As String
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        Me.Text = "再出品(" & CStr(shuppinnum) & "件目) - " & WebBrowser1.Url.ToString
+        Me.Text = "再出品(" & shuppinnum & "件目) - " & WebBrowser1.Url.ToString
 
         ' DocumentCompleted also fires for each frame, so only the top-level page, whose Url
         ' matches e.Url, drives the steps.
