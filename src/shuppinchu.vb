@@ -132,13 +132,10 @@ Public Class shuppinchu
         ' such as "500円" is not taken; at most 30 are kept.
         Dim reg As Regex = New Regex("\>([0-9,]+円)\</td>", RegexOptions.IgnoreCase Or RegexOptions.Compiled)  '正規表現
         Dim ms As MatchCollection = reg.Matches(pagehtml)                '同じ文字列が複数存在する場合
-        Dim count As Integer = ms.Count
-        Dim groupString As String
         n = 0
         For Each m In ms                      '一致した文字列
             If n > UBound(kingaku) Then Exit For
-            groupString = m.Groups(1).Value  '正規表現で（）で抽出した文字列
-            kingaku(n) = groupString         'メモリデータ
+            kingaku(n) = m.Groups(1).Value  '正規表現で（）で抽出した文字列
             n = n + 1
         Next
     End Function
@@ -151,12 +148,9 @@ Public Class shuppinchu
         ' Captures values such as ">3日<" or ">45分<", giving "3日" or "45分".
         Dim reg As Regex = New Regex("\>([0-9,]+(日|時間|分))\<", RegexOptions.IgnoreCase Or RegexOptions.Compiled)  '正規表現
         Dim ms As MatchCollection = reg.Matches(pagehtml)                '同じ文字列が複数存在する場合
-        Dim count As Integer = ms.Count
-        Dim groupString As String
         n = 0
         For Each m In ms                      '一致した文字列
-            groupString = m.Groups(1).Value  '正規表現で（）で抽出した文字列
-            timeleft(n) = groupString         'メモリデータ
+            timeleft(n) = m.Groups(1).Value  '正規表現で（）で抽出した文字列
             n = n + 1
         Next
     End Function
@@ -277,7 +271,7 @@ Public Class shuppinchu
             MsgBox("出力するデータがありません。", vbCritical, "メッセージ")
             Exit Sub
         End If
-        Dim cout As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift-JIS")
+        Dim myEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift-JIS")
         With SaveFileDialog1
             .AddExtension = True             '拡張子の自動付与
             .RestoreDirectory = True         '保存先のディレクトリを復元する
@@ -285,7 +279,7 @@ Public Class shuppinchu
             .Filter = "CSV（カンマ区切り）|*.csv"    'CSVファイルを定義
             .Title = "出品中アイテムリストを保存する"      'ダイアログのタイトル
             '初期表示するディレクトリを定義
-            .InitialDirectory = My.Application.Info.DirectoryPath.ToString
+            .InitialDirectory = My.Application.Info.DirectoryPath
             'デフォルトのファイル名を定義
             .FileName = "item" & DateTime.Now.ToString("yyyyMMddHHmmss") & ".csv"
         End With
@@ -296,7 +290,7 @@ Public Class shuppinchu
             ' Any failure opening or writing the file jumps to ErrorHandler.
             On Error GoTo ErrorHandler
             'OKボタンがクリックされたとき、ファイルに書き出す
-            Dim bw As New System.IO.StreamWriter(SaveFileDialog1.FileName, False, cout)
+            Dim bw As New System.IO.StreamWriter(SaveFileDialog1.FileName, False, myEncoding)
             '見出し行
             bw.WriteLine("No,タイトル,価格,残り時間,商品URL")
             For I = 0 To all_shuppin_num - 1

@@ -148,13 +148,10 @@ Public Class torihiki_list
                                                                                                    System.Text.RegularExpressions.RegexOptions.IgnoreCase + _
                                                                                                    System.Text.RegularExpressions.RegexOptions.Compiled)
         Dim matches As System.Text.RegularExpressions.MatchCollection = reg.Matches(pagehtml)
-        Dim matchNum As Integer = matches.Count
-        Dim num9 As Integer = 0
+        Dim i As Integer = 0
         For Each matche In matches
-            Dim matches_pick As String
-            matches_pick = matche.Groups(1).Value
-            torihiki_hyouka(num9) = matches_pick
-            num9 = num9 + 1
+            torihiki_hyouka(i) = matche.Groups(1).Value
+            i = i + 1
         Next
     End Function
     Private Function kingaku_kensaku() As Integer
@@ -166,13 +163,10 @@ Public Class torihiki_list
                                                                                                    System.Text.RegularExpressions.RegexOptions.IgnoreCase + _
                                                                                                    System.Text.RegularExpressions.RegexOptions.Compiled)
         Dim matches As System.Text.RegularExpressions.MatchCollection = reg.Matches(pagehtml)
-        Dim matchNum As Integer = matches.Count
         i = 0
         For Each matche In matches
             If i > UBound(kingaku) Then Exit For
-            Dim matches_pick As String
-            matches_pick = matche.Groups(1).Value
-            kingaku(i) = matches_pick
+            kingaku(i) = matche.Groups(1).Value
             i = i + 1
         Next
     End Function
@@ -241,7 +235,7 @@ Public Class torihiki_list
             'タイトルを設定する
             .Title = "取引リストを保存する"
             '現在のディレクトリを表示する
-            .InitialDirectory = My.Application.Info.DirectoryPath.ToString
+            .InitialDirectory = My.Application.Info.DirectoryPath
             '[ファイル名]に表示する文字列
             .FileName = Date.Now.ToString("yyyyMMddHHmmss") & ".csv"
         End With
