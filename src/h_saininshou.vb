@@ -21,10 +21,9 @@ Public Class h_saininshou
         ' If the saved default account has no entry, the lookup errors are skipped and the box and
         ' label stay as designed.
         On Error Resume Next
-        TextBox1.Text = login_password(GetSetting("rembok", "login", "default", CStr(0)))
-        On Error Resume Next
-        If login_mailaddress(GetSetting("rembok", "login", "default", CStr(0))) <> "" Then
-            Label2.Text = login_mailaddress(GetSetting("rembok", "login", "default", CStr(0))) & vbCrLf & "のパスワードがセットされています。"
+        TextBox1.Text = login_password(GetSetting("rembok", "login", "default", "0"))
+        If login_mailaddress(GetSetting("rembok", "login", "default", "0")) <> "" Then
+            Label2.Text = login_mailaddress(GetSetting("rembok", "login", "default", "0")) & vbCrLf & "のパスワードがセットされています。"
         End If
     End Sub
     Sub loading_disp()

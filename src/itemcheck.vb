@@ -8,7 +8,7 @@ Public Class itemcheck
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
         ' Shows the page title and address in the caption; the status text is cleared once the
         ' page has loaded.
-        Me.Text = "商品確認 - " & WebBrowser1.Document.Title.ToString & " " & WebBrowser1.Url.ToString
+        Me.Text = "商品確認 - " & WebBrowser1.Document.Title & " " & WebBrowser1.Url.ToString
         ToolStripStatusLabel1.Text = ""
     End Sub
 

@@ -18,7 +18,6 @@ Public Class saininshou
         ' box empty.
         TextBox1.Text = Module1.login_password(GetSetting("rembok", "login", "default", 0))
 
-        On Error Resume Next
         If Module1.login_mailaddress(GetSetting("rembok", "login", "default", 0)) <> "" Then
             Label2.Text = Module1.login_mailaddress(GetSetting("rembok", "login", "default", 0)) & vbCrLf & "のパスワードがセットされています。"
         End If
